@@ -67,6 +67,8 @@ Public Class Avvio
 
 
     Function messaggio(ByVal PROVA As String) As Boolean
+        MsgBox(PROVA)
+        Return True
     End Function
 
     ''' <summary>
@@ -286,7 +288,7 @@ Public Class Avvio
         If Not FattC.Fields("AzEmail").Value Is DBNull.Value Then
             If FattC.Fields("AzEmail").Value.ToString.Length >= 7 And _
                 FattC.Fields("AzEmail").Value.ToString.Length <= 256 Then
-                objXMLFatturatrasmContatti.Telefono = FattC.Fields("AzEmail").Value
+                objXMLFatturatrasmContatti.Email = FattC.Fields("AzEmail").Value
                 IsObjContattiTimbrazione = True
             End If
         End If
