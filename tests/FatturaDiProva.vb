@@ -46,8 +46,8 @@ Friend Class FatturaDiProva
     Public Azienda As Dictionary(Of String, Object) = Valori("isFelEmettiAncheRigheNote", False)
     Public ReadOnly Cartella As String = Path.Combine(Path.GetTempPath(), "fattura_" & Guid.NewGuid().ToString("N")) & Path.DirectorySeparatorChar
 
-    ''' <summary>Writes the database and returns an Avvio connected to invoice 1 of PRINC, progressive 00001.</summary>
-    Public Function Avvio() As NPFatturaElettronicaV121.Avvio
+    ''' <summary>Writes the database and returns its ADO connection string.</summary>
+    Public Function Database() As String
         Directory.CreateDirectory(Cartella)
         Dim connessione = "Driver=SQLite3;Database=" & Cartella & "dati.db"
         Using cn As New OdbcConnection(connessione)
@@ -65,8 +65,13 @@ Friend Class FatturaDiProva
             Pagamenti.ForEach(Sub(r) Inserisci(cn, "fatturaelettronicapag", r))
             Riepilogo.ForEach(Sub(r) Inserisci(cn, "FatturaElettronicariepilogo", r))
         End Using
+        Return connessione
+    End Function
+
+    ''' <summary>An Avvio connected to invoice 1 of PRINC, progressive 00001.</summary>
+    Public Function Avvio() As NPFatturaElettronicaV121.Avvio
         Dim a As New NPFatturaElettronicaV121.Avvio
-        a.impostaConnessione(connessione, 1, "PRINC", Cartella, "00001")
+        a.impostaConnessione(Database(), 1, "PRINC", Cartella, "00001")
         Return a
     End Function
 
