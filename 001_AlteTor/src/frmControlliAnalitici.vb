@@ -8,6 +8,44 @@ Public Class frmControlliAnalitici
 
     Private CnNPS As SqlConnection
 
+#Region "Database"
+    ''' <summary>
+    ''' Opens CnNPS from Parametri, with the host's user and password when one is given. On failure
+    ''' the user is told and the result is False.
+    ''' </summary>
+    Private Function Connetti() As Boolean
+        Try
+            Dim cs As New SqlConnectionStringBuilder(Parametri.Connessione)
+            If Parametri.Ute <> "" Then
+                cs.UserID = Parametri.Ute
+                cs.Password = Parametri.Pas
+            End If
+            CnNPS = New SqlConnection(cs.ConnectionString)
+            CnNPS.Open()
+            Return True
+        Catch ex As Exception
+            MsgBox("Connessione al database non riuscita" & vbNewLine & vbNewLine & ex.Message, MsgBoxStyle.Critical, Me.Text)
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Fills a DataSet, one table per result set, through the adapter on CnNPS. With bMostraErrori
+    ''' False an error reaches the caller; with True it is shown here and Nothing is returned.
+    ''' </summary>
+    Private Function GetDataSet(ByVal sSql As String, ByRef QRY As SqlDataAdapter, ByVal bMostraErrori As Boolean) As DataSet
+        Dim DS As New DataSet
+        QRY.SelectCommand = New SqlCommand(sSql, CnNPS)
+        Try
+            QRY.Fill(DS)
+        Catch ex As Exception When bMostraErrori
+            MsgBox(ex.Message, MsgBoxStyle.Critical, Me.Text)
+            Return Nothing
+        End Try
+        Return DS
+    End Function
+#End Region
+
 
 #Region "Salvataggio"
     Dim SalvaTextRadPageViewPage_PdC As String = ""
