@@ -24,8 +24,10 @@ Friend Module Finestre
     ''' <summary>The form, loaded, with the filter popup open.</summary>
     Function Apri() As frmControlliAnalitici
         Dim f As New frmControlliAnalitici(Connessione, "sa", "segreta", 2026)
-        f.Show()
-        Attendi(Function() Controllo(Of ComboBox)(f, "CB_Sede").Items.Count > 0)
+        Assert.Empty(Raccogli(Sub()
+                                  f.Show()
+                                  Attendi(Function() f.IsDisposed OrElse Controllo(Of ComboBox)(f, "CB_Sede").Items.Count > 0)
+                              End Sub))
         Controllo(Of RadPopupEditor)(f, "RadPopupEditor1").PerformClick()
         Return f
     End Function

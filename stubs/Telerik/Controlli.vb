@@ -7,10 +7,7 @@ Public Class RadForm
 
     Public ReadOnly Property RootElement As New RootRadElement
 
-    Public Sub BeginInit() Implements ISupportInitialize.BeginInit
-    End Sub
-
-    Public Sub EndInit() Implements ISupportInitialize.EndInit
+    Private Sub Init() Implements ISupportInitialize.BeginInit, ISupportInitialize.EndInit
     End Sub
 End Class
 
@@ -22,10 +19,7 @@ Public Class RadButton
     Inherits Button
     Implements ISupportInitialize
 
-    Public Sub BeginInit() Implements ISupportInitialize.BeginInit
-    End Sub
-
-    Public Sub EndInit() Implements ISupportInitialize.EndInit
+    Private Sub Init() Implements ISupportInitialize.BeginInit, ISupportInitialize.EndInit
     End Sub
 End Class
 
@@ -58,10 +52,7 @@ Public Class RadPopupEditor
         If Contenitore.Visible Then PopupEditorElement.ClosePopup() Else PopupEditorElement.ShowPopup()
     End Sub
 
-    Public Sub BeginInit() Implements ISupportInitialize.BeginInit
-    End Sub
-
-    Public Sub EndInit() Implements ISupportInitialize.EndInit
+    Private Sub Init() Implements ISupportInitialize.BeginInit, ISupportInitialize.EndInit
     End Sub
 End Class
 
@@ -95,10 +86,7 @@ Public Class RadPopupContainer
         Controls.Add(PanelContainer)
     End Sub
 
-    Public Sub BeginInit() Implements ISupportInitialize.BeginInit
-    End Sub
-
-    Public Sub EndInit() Implements ISupportInitialize.EndInit
+    Private Sub Init() Implements ISupportInitialize.BeginInit, ISupportInitialize.EndInit
     End Sub
 End Class
 
@@ -115,10 +103,7 @@ Public Class RadPageView
         End Set
     End Property
 
-    Public Sub BeginInit() Implements ISupportInitialize.BeginInit
-    End Sub
-
-    Public Sub EndInit() Implements ISupportInitialize.EndInit
+    Private Sub Init() Implements ISupportInitialize.BeginInit, ISupportInitialize.EndInit
     End Sub
 End Class
 

@@ -46,10 +46,7 @@ Public Class RadGridView
         Griglia.ResumeLayout()
     End Sub
 
-    Public Sub BeginInit() Implements ISupportInitialize.BeginInit
-    End Sub
-
-    Public Sub EndInit() Implements ISupportInitialize.EndInit
+    Private Sub Init() Implements ISupportInitialize.BeginInit, ISupportInitialize.EndInit
     End Sub
 End Class
 
@@ -106,10 +103,7 @@ Public Class GridViewTemplate
         Griglia.AutoResizeColumns()
     End Sub
 
-    Public Sub BeginInit() Implements ISupportInitialize.BeginInit
-    End Sub
-
-    Public Sub EndInit() Implements ISupportInitialize.EndInit
+    Private Sub Init() Implements ISupportInitialize.BeginInit, ISupportInitialize.EndInit
     End Sub
 End Class
 
