@@ -30,18 +30,13 @@ Public Class frmControlliAnalitici
     End Function
 
     ''' <summary>
-    ''' Fills a DataSet, one table per result set, through the adapter on CnNPS. With bMostraErrori
-    ''' False an error reaches the caller; with True it is shown here and Nothing is returned.
+    ''' Fills a DataSet, one table per result set, through the adapter on CnNPS. Every caller passes
+    ''' Flag False; errors reach the caller.
     ''' </summary>
-    Private Function GetDataSet(ByVal sSql As String, ByRef QRY As SqlDataAdapter, ByVal bMostraErrori As Boolean) As DataSet
+    Private Function GetDataSet(ByVal sSql As String, ByRef QRY As SqlDataAdapter, ByVal Flag As Boolean) As DataSet
         Dim DS As New DataSet
         QRY.SelectCommand = New SqlCommand(sSql, CnNPS)
-        Try
-            QRY.Fill(DS)
-        Catch ex As Exception When bMostraErrori
-            MsgBox(ex.Message, MsgBoxStyle.Critical, Me.Text)
-            Return Nothing
-        End Try
+        QRY.Fill(DS)
         Return DS
     End Function
 #End Region

@@ -4,19 +4,11 @@
 Imports System.Data.Odbc
 
 Public Enum CursorTypeEnum
-    adOpenUnspecified = -1
-    adOpenForwardOnly = 0
-    adOpenKeyset = 1
-    adOpenDynamic = 2
     adOpenStatic = 3
 End Enum
 
 Public Enum LockTypeEnum
-    adLockUnspecified = -1
     adLockReadOnly = 1
-    adLockPessimistic = 2
-    adLockOptimistic = 3
-    adLockBatchOptimistic = 4
 End Enum
 
 Public Class Connection
@@ -31,11 +23,6 @@ Public Class Connection
         cn.Open()
         Odbc = cn
     End Sub
-
-    Public Sub Close()
-        Odbc.Close()
-        Odbc = Nothing
-    End Sub
 End Class
 
 ''' <summary>
@@ -45,7 +32,7 @@ Public Class Recordset
     Private Tabella As DataTable
     Private Posizione As Integer
 
-    Public Sub Open(ByVal Source As String, ByVal ActiveConnection As Connection, Optional ByVal CursorType As CursorTypeEnum = CursorTypeEnum.adOpenUnspecified, Optional ByVal LockType As LockTypeEnum = LockTypeEnum.adLockUnspecified)
+    Public Sub Open(ByVal Source As String, ByVal ActiveConnection As Connection, ByVal CursorType As CursorTypeEnum, ByVal LockType As LockTypeEnum)
         If Tabella IsNot Nothing Then Throw New InvalidOperationException("Operation is not allowed when the object is open.")
         Dim t As New DataTable
         Using da As New OdbcDataAdapter(Source, ActiveConnection.Odbc)
@@ -109,16 +96,16 @@ End Class
 
 Public Class Field
     Private ReadOnly Origine As Recordset
-    Public ReadOnly Property Name As String
+    Private ReadOnly Nome As String
 
     Friend Sub New(ByVal rs As Recordset, ByVal Nome As String)
         Origine = rs
-        Name = Nome
+        Me.Nome = Nome
     End Sub
 
     Public ReadOnly Property Value As Object
         Get
-            Return Origine.Valore(Name)
+            Return Origine.Valore(Nome)
         End Get
     End Property
 End Class
