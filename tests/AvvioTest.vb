@@ -23,11 +23,11 @@ Public Class AvvioTest
     <Fact>
     Sub GetStringaXML_restituisce_la_fattura_con_i_caratteri_oltre_126_come_riferimenti()
         Dim f As New FatturaDiProva
-        f.Testa("ragsoc") = "Città è"
+        f.Testa("ragsoc") = "Città è € 😀"
         Dim testo As String = Nothing
         Dim a = f.Avvio()
         Assert.Empty(Raccogli(Sub() testo = a.GetStringaXML()))
-        Assert.Contains("<Denominazione>Citt&#224; &#232;</Denominazione>", testo)
+        Assert.Contains("<Denominazione>Citt&#224; &#232; &#8364; &#128512;</Denominazione>", testo)
         Dim x = XElement.Parse(testo)
         Assert.Equal("{http://ivaservizi.agenziaentrate.gov.it/docs/xsd/fatture/v1.2}FatturaElettronica", x.Name.ToString)
         Assert.Equal("FPA12", x.@versione)
@@ -308,16 +308,17 @@ Public Class AvvioTest
     End Sub
 
     <Fact>
-    Sub Modalita_di_pagamento_dal_testo_e_IBAN_senza_spazi()
+    Sub Modalita_di_pagamento_dal_testo_e_IBAN_senza_spazi_o_assente()
         Dim f As New FatturaDiProva
         Dim testi = {"contanti", "Vista Fattura", "Ri.Ba.", "Giro conto su conti di contab. speciale", "Trattenuta su somme già riscosse", "Bonifico ", "SEPA Dir Debit B2B"}
         f.Pagamenti.Clear()
         For i = 0 To testi.Length - 1
             f.Pagamenti.Add(FatturaDiProva.Valori("idPnotaGener", 500, "rata", i + 1, "tipopag", testi(i), "DataScadorPag", New Date(2026, 5, i + 1),
-                                                  "CntrValutaAzienda", 10.5, "IBAN", "it60 x054"))
+                                                  "CntrValutaAzienda", 10.5, "IBAN", If(i = 0, Nothing, "it60 x054")))
         Next
         Dim dettagli = f.Xml()...<DettaglioPagamento>
         Assert.Equal({"MP01", "MP01", "MP12", "MP15", "MP22", Nothing, "MP21"}, dettagli.Select(Function(d) d.<ModalitaPagamento>.Value))
-        Assert.Equal({"2026-05-01", "10.50", "IT60X054"}, dettagli(0).Elements.Skip(1).Select(Function(e) e.Value))
+        Assert.Equal({"2026-05-01", "10.50"}, dettagli(0).Elements.Skip(1).Select(Function(e) e.Value))
+        Assert.Equal({"2026-05-02", "10.50", "IT60X054"}, dettagli(1).Elements.Skip(1).Select(Function(e) e.Value))
     End Sub
 End Class

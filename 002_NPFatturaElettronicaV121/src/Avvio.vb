@@ -65,6 +65,11 @@ Public Class Avvio
     ''' </summary>
     Private NomeFileFinale As String = ""
 
+    ''' <summary>
+    ''' Built once with the overrides, which never change, and shared by every call.
+    ''' </summary>
+    Private Shared cFatturaSerializerCondiviso As XmlSerializer
+
 
     Function messaggio(ByVal PROVA As String) As Boolean
         MsgBox(PROVA)
@@ -73,12 +78,13 @@ Public Class Avvio
 
     ''' <summary>
     ''' Must be called before any generation method. It opens the instance's single ADO
-    ''' connection; opening an already open connection raises an ADO error. There is no error
+    ''' connection, closing it first if an earlier call left it open. There is no error
     ''' handler here, so failures reach the caller instead of returning False.
     ''' </summary>
     Function impostaConnessione(ByVal connessione As String, ByVal fIdFatt As Integer, ByVal fsede As String, ByVal fpercorso As String, ByVal fprogressivoInvio As String) As Boolean
         impostaConnessione = False
         fatturaOK = False
+        If db.State = ADODB.ObjectStateEnum.adStateOpen Then db.Close()
         db.Open(connessione)
         idFatt = fIdFatt
         codicesede = fsede
@@ -92,6 +98,7 @@ Public Class Avvio
     Function impostaConnessioneUP(ByVal connessione As String, ByVal u As String, ByVal p As String, ByVal fIdFatt As Integer, ByVal fsede As String, ByVal fpercorso As String, ByVal fprogressivoInvio As String) As Boolean
         impostaConnessioneUP = False
         fatturaOK = False
+        If db.State = ADODB.ObjectStateEnum.adStateOpen Then db.Close()
         db.Open(connessione, u, p)
         idFatt = fIdFatt
         codicesede = fsede
@@ -983,8 +990,10 @@ ControlloAltriDatiGestionali:
                         objXMLPagamentoDettaglioPagamento.ImportoPagamento = Double.Parse(rsFEPag.Fields("CntrValutaAzienda").Value).ToString("F02", cInvar)
                         Replace(objXMLPagamentoDettaglioPagamento.ImportoPagamento, ",", ".")
                         ' Spaces are removed and letters uppercased, so "it60 x054" becomes
-                        ' "IT60X054".
-                        objXMLPagamentoDettaglioPagamento.IBAN = Replace(rsFEPag.Fields("IBAN").Value, " ", "").ToUpper
+                        ' "IT60X054". A payment without IBAN, such as cash, writes none.
+                        If rsFEPag.Fields("IBAN").Value.ToString <> "" Then
+                            objXMLPagamentoDettaglioPagamento.IBAN = Replace(rsFEPag.Fields("IBAN").Value, " ", "").ToUpper
+                        End If
 
                         dettagliopagamento.Add(objXMLPagamentoDettaglioPagamento)
 
@@ -1034,7 +1043,8 @@ ControlloAltriDatiGestionali:
                 objXMLFattura.versione = "FPR12"
             End If
 
-            Dim cFatturaSerializer As XmlSerializer = New XmlSerializer(objXMLFattura.GetType, overrideAttributi)
+            If cFatturaSerializerCondiviso Is Nothing Then cFatturaSerializerCondiviso = New XmlSerializer(objXMLFattura.GetType, overrideAttributi)
+            Dim cFatturaSerializer As XmlSerializer = cFatturaSerializerCondiviso
 
             Dim ns As XmlSerializerNamespaces = New XmlSerializerNamespaces
             ' The p prefix maps to the same namespace as the root, so the root is written as
@@ -1103,6 +1113,7 @@ ControlloAltriDatiGestionali:
         FattC.Close()
         rsFEPag.Close()
         rsFERiePilogo.Close()
+        rsAzienda.Close()
 
         ' Set only after a complete run. The early returns for missing data leave it at its
         ' previous value.
@@ -1121,9 +1132,8 @@ errorHandler:
     End Function
 
     ''' <summary>
-    ''' Characters with Asc 0–126 are copied unchanged. Those with 127–254 are replaced by a
-    ''' numeric reference. Example with code page 1252: "è" (232) becomes "&amp;#232;". Asc uses
-    ''' the system ANSI code page. Values that fall in no case, such as 255, are not written.
+    ''' Characters with code 0–126 are copied unchanged. The others are replaced by a numeric
+    ''' reference to their Unicode code point: "è" becomes "&amp;#232;", "€" "&amp;#8364;".
     ''' </summary>
     Private Function TrattaStringa(ByVal stringaInput As String) As String
 
@@ -1135,11 +1145,15 @@ errorHandler:
         Dim i As Integer
 
         For i = 1 To Len(StringaRead)
-            Xasc = Asc(Mid(StringaRead, i, 1))
+            Xasc = AscW(Mid(StringaRead, i, 1))
             Select Case Xasc
                 Case 0 To 126
                     StringaWrite = StringaWrite & Mid(StringaRead, i, 1)
-                Case 127 To 254
+                Case &HD800 To &HDBFF
+                    ' A surrogate pair is one character outside the BMP: one reference to its code point.
+                    StringaWrite = StringaWrite & "&#" & Char.ConvertToUtf32(StringaRead, i - 1) & ";"
+                    i = i + 1
+                Case Else
                     StringaWrite = StringaWrite & "&#" & Xasc & ";"
             End Select
         Next

@@ -11,6 +11,11 @@ Public Enum LockTypeEnum
     adLockReadOnly = 1
 End Enum
 
+Public Enum ObjectStateEnum
+    adStateClosed = 0
+    adStateOpen = 1
+End Enum
+
 Public Class Connection
     Friend Odbc As OdbcConnection
 
@@ -22,6 +27,17 @@ Public Class Connection
         Dim cn As New OdbcConnection(cs.ConnectionString)
         cn.Open()
         Odbc = cn
+    End Sub
+
+    Public ReadOnly Property State As ObjectStateEnum
+        Get
+            Return If(Odbc Is Nothing, ObjectStateEnum.adStateClosed, ObjectStateEnum.adStateOpen)
+        End Get
+    End Property
+
+    Public Sub Close()
+        Odbc.Close()
+        Odbc = Nothing
     End Sub
 End Class
 
