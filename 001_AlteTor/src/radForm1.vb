@@ -31,12 +31,12 @@ Public Class RadForm1
 
     End Sub
 
-    Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
 
         ' Trimmed fields joined by underscores; the designer defaults give "PNOTA_16020_PRINC".
-        Dim Ss = "PNOTA_" & TextBox1.Text.Trim & "_" & TextBox2.Text.Trim
+        Dim Messaggio = "PNOTA_" & TextBox1.Text.Trim & "_" & TextBox2.Text.Trim
 
-        Class1.OnMessageEvent(Ss)
+        Class1.OnMessageEvent(Messaggio)
 
     End Sub
 
