@@ -280,7 +280,7 @@ Public Class Avvio
 
 
         Dim objXMLFatturatrasmContatti As New ContattiTrasmittente
-        Dim IsObjContattiTimbrazione As Boolean = False
+        Dim IsObjContattiValido As Boolean = False
 
         ' se ci sono dati telefonici validi
         If Not FattC.Fields("AzTel").Value Is DBNull.Value Then
@@ -288,7 +288,7 @@ Public Class Avvio
             If FattC.Fields("AzTel").Value.ToString.Length >= 5 And _
                 FattC.Fields("AzTel").Value.ToString.Length <= 12 Then
                 objXMLFatturatrasmContatti.Telefono = FattC.Fields("AzTel").Value
-                IsObjContattiTimbrazione = True
+                IsObjContattiValido = True
             End If
         End If
 
@@ -296,12 +296,12 @@ Public Class Avvio
             If FattC.Fields("AzEmail").Value.ToString.Length >= 7 And _
                 FattC.Fields("AzEmail").Value.ToString.Length <= 256 Then
                 objXMLFatturatrasmContatti.Email = FattC.Fields("AzEmail").Value
-                IsObjContattiTimbrazione = True
+                IsObjContattiValido = True
             End If
         End If
         ' ContattiTrasmittente is attached only when at least one contact passed its check, so
         ' no empty element is written.
-        If IsObjContattiTimbrazione Then
+        If IsObjContattiValido Then
             objXMLFatturaTrasmissione.ContattiTrasmittente = objXMLFatturatrasmContatti
         End If
 
@@ -309,7 +309,7 @@ Public Class Avvio
         objXMLFatturaHeader.DatiTrasmissione = objXMLFatturaTrasmissione
 
         Dim objXMLCedente As New CedentePrestatore ' oggetto che descrive il cedente prestatore
-        Dim objXMLFatturaCdentePrestDatiAnagrafici As New DatiAnagrafici
+        Dim objXMLFatturaCedentePrestDatiAnagrafici As New DatiAnagrafici
         Dim objXMLFatturaIdFiscale As New IdFiscaleIVA
 
 3:
@@ -324,20 +324,20 @@ Public Class Avvio
                                              FattC.Fields("AZPI").Value.ToString.Substring(2), _
                                              FattC.Fields("AZPI").Value)
 
-        objXMLFatturaCdentePrestDatiAnagrafici.IdFiscaleIVA = objXMLFatturaIdFiscale
+        objXMLFatturaCedentePrestDatiAnagrafici.IdFiscaleIVA = objXMLFatturaIdFiscale
 
         ' A fiscal code shorter than 5 characters is treated as not filled in and left out.
         If Len(FattC.Fields("AZCF").Value) >= 5 Then ' controlla che il dato fiscale sia valorizzato
-            objXMLFatturaCdentePrestDatiAnagrafici.CodiceFiscale = FattC.Fields("AZCF").Value.ToString.ToUpper
+            objXMLFatturaCedentePrestDatiAnagrafici.CodiceFiscale = FattC.Fields("AZCF").Value.ToString.ToUpper
         End If
 
         Dim objXMLFatturaCedentePrestatoreAnagrafica As New Anagrafica
         ' AzRagSoc is passed to TroncaStringa without a null check, so it must not be null.
         objXMLFatturaCedentePrestatoreAnagrafica.Denominazione = TroncaStringa(FattC.Fields("AzRagSoc").Value, 80)
 
-        objXMLFatturaCdentePrestDatiAnagrafici.Anagrafica = objXMLFatturaCedentePrestatoreAnagrafica
-        objXMLFatturaCdentePrestDatiAnagrafici.RegimeFiscale = FattC.Fields("cmbRegimeFiscale").Value
-        objXMLCedente.DatiAnagrafici = objXMLFatturaCdentePrestDatiAnagrafici
+        objXMLFatturaCedentePrestDatiAnagrafici.Anagrafica = objXMLFatturaCedentePrestatoreAnagrafica
+        objXMLFatturaCedentePrestDatiAnagrafici.RegimeFiscale = FattC.Fields("cmbRegimeFiscale").Value
+        objXMLCedente.DatiAnagrafici = objXMLFatturaCedentePrestDatiAnagrafici
 
         Dim objXMLFatturaCedentePrestatoreSede As New Sede
         objXMLFatturaCedentePrestatoreSede.Indirizzo = TroncaStringa(FattC.Fields("AZIndirizzo").Value.ToString.ToUpper, 60)
@@ -355,7 +355,7 @@ Public Class Avvio
         '******************************************
 
         Dim objXMLFatturaCessionarioCommittente As New CessionarioCommittente ' oggetto che apre / chiude il tag Cessionario Committente
-        Dim objXMLFatturaCessionarooCommDatiAnagrafici As New DatiAnagrafici ' oggetto che apre e chiude la tag dei dati Anagrafici
+        Dim objXMLFatturaCessionarioCommDatiAnagrafici As New DatiAnagrafici ' oggetto che apre e chiude la tag dei dati Anagrafici
         ' A null field converts to an empty string, so both null and empty skip IdFiscaleIVA.
         If Not String.IsNullOrEmpty(FattC.Fields("PartitaIva").Value.ToString) Then
             Dim objXMLFatturaCessCommIdFiscale As New IdFiscaleIVA
@@ -369,18 +369,18 @@ Public Class Avvio
                                                    FattC.Fields("PartitaIva").Value.ToString.Substring(2), _
                                                    FattC.Fields("PartitaIva").Value)
 
-            objXMLFatturaCessionarooCommDatiAnagrafici.IdFiscaleIVA = objXMLFatturaCessCommIdFiscale
+            objXMLFatturaCessionarioCommDatiAnagrafici.IdFiscaleIVA = objXMLFatturaCessCommIdFiscale
 
         End If
         If Not String.IsNullOrEmpty(FattC.Fields("codicefiscale").Value.ToString) Then
-            objXMLFatturaCessionarooCommDatiAnagrafici.CodiceFiscale = FattC.Fields("codicefiscale").Value.ToString.ToUpper
+            objXMLFatturaCessionarioCommDatiAnagrafici.CodiceFiscale = FattC.Fields("codicefiscale").Value.ToString.ToUpper
         End If
-        Dim objXMLFatturaCessioarioCommittenteAnagrafica As New Anagrafica ' oggetto contenente la ragione sociale del destinatario
+        Dim objXMLFatturaCessionarioCommittenteAnagrafica As New Anagrafica ' oggetto contenente la ragione sociale del destinatario
 
-        objXMLFatturaCessioarioCommittenteAnagrafica.Denominazione = TroncaStringa(FattC.Fields("ragsoc").Value, 80)
+        objXMLFatturaCessionarioCommittenteAnagrafica.Denominazione = TroncaStringa(FattC.Fields("ragsoc").Value, 80)
 
-        objXMLFatturaCessionarooCommDatiAnagrafici.Anagrafica = objXMLFatturaCessioarioCommittenteAnagrafica
-        objXMLFatturaCessionarioCommittente.DatiAnagrafici = objXMLFatturaCessionarooCommDatiAnagrafici
+        objXMLFatturaCessionarioCommDatiAnagrafici.Anagrafica = objXMLFatturaCessionarioCommittenteAnagrafica
+        objXMLFatturaCessionarioCommittente.DatiAnagrafici = objXMLFatturaCessionarioCommDatiAnagrafici
 
         ' Sede del Cliente
         Dim objXMLFatturaCessionarioCommittenteSede As New Sede
@@ -400,7 +400,7 @@ Public Class Avvio
 
         '****************************************************************************
         ' TerzoIntermediario
-        Dim objXMLFatturaDatiTerzoiIntermediario As New DatiAnagraficiSoggettoEmittente
+        Dim objXMLFatturaDatiTerzoIntermediario As New DatiAnagraficiSoggettoEmittente
         Dim objXMLFatturaTerzoIntermediarioSoggettoEmittente As New TerzoIntermediarioOSoggettoEmittente
 
 550:
@@ -408,49 +408,49 @@ Public Class Avvio
         ' attached and SoggettoEmittente set to TZ; otherwise it is CC.
         If Not String.IsNullOrEmpty(rsAzienda.Fields("StatoEstero_ISO3166_C2").Value.ToString) Then
             IsObjTerzoIntermediarioValido = True
-            Dim objXMLFatturaTerziIntermediarioIdFiscaleIVA As New IdFiscaleIVA
+            Dim objXMLFatturaTerzoIntermediarioIdFiscaleIVA As New IdFiscaleIVA
 5501:
-            objXMLFatturaTerziIntermediarioIdFiscaleIVA.IdPaese = rsAzienda.Fields("StatoEstero_ISO3166_C2").Value.ToString
+            objXMLFatturaTerzoIntermediarioIdFiscaleIVA.IdPaese = rsAzienda.Fields("StatoEstero_ISO3166_C2").Value.ToString
 5502:
-            objXMLFatturaTerziIntermediarioIdFiscaleIVA.IdCodice = rsAzienda.Fields("TZ_IdFiscaleIva_IdCodice").Value.ToString.Trim
+            objXMLFatturaTerzoIntermediarioIdFiscaleIVA.IdCodice = rsAzienda.Fields("TZ_IdFiscaleIva_IdCodice").Value.ToString.Trim
 5503:
-            objXMLFatturaDatiTerzoiIntermediario.IdFiscaleIVA = objXMLFatturaTerziIntermediarioIdFiscaleIVA
+            objXMLFatturaDatiTerzoIntermediario.IdFiscaleIVA = objXMLFatturaTerzoIntermediarioIdFiscaleIVA
         End If
 551:
         If Not String.IsNullOrEmpty(rsAzienda.Fields("TZ_CodiceFiscale").Value.ToString) Then
             IsObjTerzoIntermediarioValido = True
-            objXMLFatturaDatiTerzoiIntermediario.CodiceFiscale = rsAzienda.Fields("TZ_CodiceFiscale").Value.ToString.ToUpper
+            objXMLFatturaDatiTerzoIntermediario.CodiceFiscale = rsAzienda.Fields("TZ_CodiceFiscale").Value.ToString.ToUpper
         End If
-        Dim objXMLFatturatoiIntermed_Anagrafica As New Anagrafica
+        Dim objXMLFatturaTerzoIntermediarioAnagrafica As New Anagrafica
 552:
         If Not String.IsNullOrEmpty(rsAzienda.Fields("TZ_Anagrafica_Denominazione").Value.ToString) Then
             IsObjTerzoIntermediarioValido = True
-            objXMLFatturatoiIntermed_Anagrafica.Denominazione = rsAzienda.Fields("TZ_Anagrafica_Denominazione").Value.ToString
+            objXMLFatturaTerzoIntermediarioAnagrafica.Denominazione = rsAzienda.Fields("TZ_Anagrafica_Denominazione").Value.ToString
         End If
         If Not String.IsNullOrEmpty(rsAzienda.Fields("TZ_Anagrafica_Nome").Value.ToString) Then
             IsObjTerzoIntermediarioValido = True
-            objXMLFatturatoiIntermed_Anagrafica.Nome = rsAzienda.Fields("TZ_Anagrafica_Nome").Value.ToString
+            objXMLFatturaTerzoIntermediarioAnagrafica.Nome = rsAzienda.Fields("TZ_Anagrafica_Nome").Value.ToString
         End If
 553:
         If Not String.IsNullOrEmpty(rsAzienda.Fields("TZ_Anagrafica_Cognome").Value.ToString) Then
             IsObjTerzoIntermediarioValido = True
-            objXMLFatturatoiIntermed_Anagrafica.cognome = rsAzienda.Fields("TZ_Anagrafica_Cognome").Value.ToString
+            objXMLFatturaTerzoIntermediarioAnagrafica.Cognome = rsAzienda.Fields("TZ_Anagrafica_Cognome").Value.ToString
         End If
 554:
         If Not String.IsNullOrEmpty(rsAzienda.Fields("TZ_Titolo").Value.ToString) Then
             IsObjTerzoIntermediarioValido = True
-            objXMLFatturatoiIntermed_Anagrafica.Titolo = rsAzienda.Fields("TZ_Titolo").Value.ToString
+            objXMLFatturaTerzoIntermediarioAnagrafica.Titolo = rsAzienda.Fields("TZ_Titolo").Value.ToString
         End If
 555:
         If Not String.IsNullOrEmpty(rsAzienda.Fields("TZ_CodEORI").Value.ToString) Then
             IsObjTerzoIntermediarioValido = True
-            objXMLFatturatoiIntermed_Anagrafica.CodEORI = rsAzienda.Fields("TZ_CodEORI").Value.ToString
+            objXMLFatturaTerzoIntermediarioAnagrafica.CodEORI = rsAzienda.Fields("TZ_CodEORI").Value.ToString
         End If
 
-        objXMLFatturaDatiTerzoiIntermediario.Anagrafica = objXMLFatturatoiIntermed_Anagrafica
+        objXMLFatturaDatiTerzoIntermediario.Anagrafica = objXMLFatturaTerzoIntermediarioAnagrafica
 
 
-        objXMLFatturaTerzoIntermediarioSoggettoEmittente.DatiAnagrafici = objXMLFatturaDatiTerzoiIntermediario
+        objXMLFatturaTerzoIntermediarioSoggettoEmittente.DatiAnagrafici = objXMLFatturaDatiTerzoIntermediario
 556:
         If IsObjTerzoIntermediarioValido = True Then
             objXMLFatturaHeader.TerzoIntermediarioOSoggettoEmittente = objXMLFatturaTerzoIntermediarioSoggettoEmittente
@@ -619,8 +619,8 @@ Public Class Avvio
             rsCorpoFattura.MoveFirst()
 
 
-            Dim ControlloStringaSeRigaNotaInizialeSpostati As Boolean
-            ControlloStringaSeRigaNotaInizialeSpostati = False
+            Dim IsRigaNotaInserita As Boolean
+            IsRigaNotaInserita = False
 
 
             Dim ContaRigheDettaglio As Integer = 0
@@ -760,7 +760,7 @@ NotaRigaRif:
 748:
                     objXMLDettaglioLinee.Natura = "N2"
                     ' Tells the summary step that at least one N2 note line was written.
-                    ControlloStringaSeRigaNotaInizialeSpostati = True
+                    IsRigaNotaInserita = True
                 End If
 
 ControlloAltriDatiGestionali:
@@ -816,13 +816,13 @@ ControlloAltriDatiGestionali:
             Dim objEleDatiRiepilogo As New List(Of DatiRiepilogo) ' variabile che contiene la dichiarazione degli oggetti riepilogativi
             ' separati per ciascuna tipologia di iva usata
 
-            Dim IsCampoNaturaImpostato As Boolean
+            Dim IsRiepilogoN2Presente As Boolean
 
             If rsFERiePilogo.RecordCount() > 0 Then
 
 
                 ' reimposta la variabile di controllo valorizzazione
-                IsCampoNaturaImpostato = False
+                IsRiepilogoN2Presente = False
                 rsFERiePilogo.MoveFirst()
                 Do Until rsFERiePilogo.EOF
                     Dim objDatiRiepilogoSingoliElementi As New DatiRiepilogo
@@ -842,7 +842,7 @@ ControlloAltriDatiGestionali:
                             objDatiRiepilogoSingoliElementi.Natura = "N2"
                             ' Only this branch marks that an N2 summary exists. The other
                             ' natures do not affect the extra row added after the loop.
-                            IsCampoNaturaImpostato = True
+                            IsRiepilogoN2Presente = True
                         ElseIf rsFERiePilogo.Fields("chkNonImponibile").Value = True Then
                             objDatiRiepilogoSingoliElementi.Natura = "N3"
                         ElseIf rsFERiePilogo.Fields("chkesente").Value = True Then
@@ -870,8 +870,8 @@ ControlloAltriDatiGestionali:
             End If
             ' Note lines are written with Natura N2. If no summary row already carried N2, a
             ' zero N2 summary entry is added so that the N2 used by the lines has a matching
-            ' DatiRiepilogo. Only N2 rows in the loop above set IsCampoNaturaImpostato.
-            If ControlloStringaSeRigaNotaInizialeSpostati And IsCampoNaturaImpostato = False Then
+            ' DatiRiepilogo. Only N2 rows in the loop above set IsRiepilogoN2Presente.
+            If IsRigaNotaInserita And IsRiepilogoN2Presente = False Then
                 Dim objDatiRiepilogoSingoliElementi As New DatiRiepilogo
                 objDatiRiepilogoSingoliElementi.AliquotaIVA = "0.00"
                 objDatiRiepilogoSingoliElementi.ImponibileImporto = "0.00"
@@ -879,8 +879,8 @@ ControlloAltriDatiGestionali:
                 objDatiRiepilogoSingoliElementi.Natura = "N2"
                 objDatiRiepilogoSingoliElementi.EsigibilitaIVA = Nothing
                 objEleDatiRiepilogo.Add(objDatiRiepilogoSingoliElementi)
-                ControlloStringaSeRigaNotaInizialeSpostati = False
-                IsCampoNaturaImpostato = True
+                IsRigaNotaInserita = False
+                IsRiepilogoN2Presente = True
             End If
 
 
