@@ -68,7 +68,7 @@ Public Class Avvio
     ''' <summary>
     ''' Built once with the overrides, which never change, and shared by every call.
     ''' </summary>
-    Private Shared cFatturaSerializerCondiviso As XmlSerializer
+    Private Shared cFatturaSerializer As XmlSerializer
 
 
     Function messaggio(ByVal PROVA As String) As Boolean
@@ -696,7 +696,7 @@ Public Class Avvio
 
                     objXMLDettaglioLinee.ScontoMaggiorazione = New ScontoMaggiorazione
                     objXMLDettaglioLinee.ScontoMaggiorazione.Tipo = "SC"
-                    objXMLDettaglioLinee.ScontoMaggiorazione.Importo = Decimal.Parse(ImportoUnitarioSconto).ToString("F02", cInvar)
+                    objXMLDettaglioLinee.ScontoMaggiorazione.Importo = ImportoUnitarioSconto.ToString("F02", cInvar)
                 End If
 
                 If Not String.IsNullOrEmpty(rsCorpoFattura.Fields("codArt").Value.ToString) Then
@@ -740,7 +740,6 @@ NotaRigaRif:
 
                 If elaboraRigaNota Then
 
-                    IsDettaglioLinee = True
                     IsDettaglioLinee = True
                     ContaRigheDettaglio = ContaRigheDettaglio + 1
 
@@ -1043,8 +1042,7 @@ ControlloAltriDatiGestionali:
                 objXMLFattura.versione = "FPR12"
             End If
 
-            If cFatturaSerializerCondiviso Is Nothing Then cFatturaSerializerCondiviso = New XmlSerializer(objXMLFattura.GetType, overrideAttributi)
-            Dim cFatturaSerializer As XmlSerializer = cFatturaSerializerCondiviso
+            If cFatturaSerializer Is Nothing Then cFatturaSerializer = New XmlSerializer(objXMLFattura.GetType, overrideAttributi)
 
             Dim ns As XmlSerializerNamespaces = New XmlSerializerNamespaces
             ' The p prefix maps to the same namespace as the root, so the root is written as
@@ -1138,20 +1136,19 @@ errorHandler:
     Private Function TrattaStringa(ByVal stringaInput As String) As String
 
         ' Scrive rimanendo all'interno della tabella ASCII estesa
-        Dim StringaRead As String = stringaInput
         Dim StringaWrite As String = ""
 
         Dim Xasc As Integer
         Dim i As Integer
 
-        For i = 1 To Len(StringaRead)
-            Xasc = AscW(Mid(StringaRead, i, 1))
+        For i = 1 To Len(stringaInput)
+            Xasc = AscW(Mid(stringaInput, i, 1))
             Select Case Xasc
                 Case 0 To 126
-                    StringaWrite = StringaWrite & Mid(StringaRead, i, 1)
+                    StringaWrite = StringaWrite & Mid(stringaInput, i, 1)
                 Case &HD800 To &HDBFF
                     ' A surrogate pair is one character outside the BMP: one reference to its code point.
-                    StringaWrite = StringaWrite & "&#" & Char.ConvertToUtf32(StringaRead, i - 1) & ";"
+                    StringaWrite = StringaWrite & "&#" & Char.ConvertToUtf32(stringaInput, i - 1) & ";"
                     i = i + 1
                 Case Else
                     StringaWrite = StringaWrite & "&#" & Xasc & ";"
