@@ -78,7 +78,7 @@ Public Class frmControlliAnalitici
     End Sub
 
 
-    Private Sub RB_Sedi_SoloPrincipale_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmControlliAnalitici_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         TimerLoad.Enabled = True
     End Sub
 
@@ -96,11 +96,8 @@ Public Class frmControlliAnalitici
         ' Without a connection the form closes and nothing else is loaded.
         If Not Connetti() Then Me.Close() : Exit Sub
 
-        Dim QRY As New SqlDataAdapter
-        Dim DS As DataSet
         Dim DRAzienda As DataRow
         Dim sSql As String = "Select * from AziendaAnagrafica"
-        DS = GetDataSet(sSql, QRY, False)
         DRAzienda = GetDataSet(sSql, New SqlDataAdapter, False).Tables(0).Rows(0)
         Me.Text &= " - " & DRAzienda.Item("RagSoc")
 
@@ -111,7 +108,7 @@ Public Class frmControlliAnalitici
         Else
             Ck_Tipo_Commerciale.Checked = True
         End If
-        CaricaCombo_AnnoEsecizio(CB_AnnoEsercizio)
+        CaricaCombo_AnnoEsercizio(CB_AnnoEsercizio)
 
         CaricaCombo_Sede(CB_Sede)
         ' CheckedChanged never fires for the designer default (Solo Principale), so visibility is
@@ -189,7 +186,7 @@ Public Class frmControlliAnalitici
 #End Region
 
 #Region "Caricamento combo"
-    Private Sub CaricaCombo_AnnoEsecizio(ByRef CB As ComboBox)
+    Private Sub CaricaCombo_AnnoEsercizio(ByRef CB As ComboBox)
 
         CB.Items.Clear()
         Dim Annoid As Integer = -1
@@ -244,11 +241,9 @@ Public Class frmControlliAnalitici
 
 #Region "data to integer"
     Private Function DateToInteger(ByVal valore As Date) As Integer
-        Dim valint As Integer
         ' Packs a date as yyyyMMdd, e.g. 1 April 2023 gives 2023*10000 + 4*100 + 1 = 20230401.
         ' Later dates always give larger numbers.
-        valint = valore.Year * 10000 + valore.Month * 100 + valore.Day
-        Return valint
+        Return valore.Year * 10000 + valore.Month * 100 + valore.Day
     End Function
 #End Region
 
@@ -265,10 +260,9 @@ Public Class frmControlliAnalitici
                 Dim f As New Drawing.Font(Lbl_Escludi_AperturaChiusura.Font, FontStyle.Bold)
                 Lbl_Escludi_AperturaChiusura.Font = f
             Else
-                Dim f As New Drawing.Font(CType(sender, CheckBox).Font, FontStyle.Bold)
-                CType(sender, CheckBox).Font = f
+                Dim f As New Drawing.Font(ckBox.Font, FontStyle.Bold)
+                ckBox.Font = f
             End If
-            ckBox = Nothing
         ElseIf TypeOf sender Is System.Windows.Forms.RadioButton Then
             Dim f As New Drawing.Font(CType(sender, RadioButton).Font, FontStyle.Bold)
             CType(sender, RadioButton).Font = f
@@ -282,10 +276,9 @@ Public Class frmControlliAnalitici
                 Dim f As New Drawing.Font(Lbl_Escludi_AperturaChiusura.Font, FontStyle.Regular)
                 Lbl_Escludi_AperturaChiusura.Font = f
             Else
-                Dim f As New Drawing.Font(CType(sender, CheckBox).Font, FontStyle.Regular)
-                CType(sender, CheckBox).Font = f
+                Dim f As New Drawing.Font(ckBox.Font, FontStyle.Regular)
+                ckBox.Font = f
             End If
-            ckBox = Nothing
         ElseIf TypeOf sender Is System.Windows.Forms.RadioButton Then
             Dim f As New Drawing.Font(CType(sender, RadioButton).Font, FontStyle.Regular)
             CType(sender, RadioButton).Font = f
