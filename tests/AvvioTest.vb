@@ -1,7 +1,7 @@
 Imports System.IO
 Imports System.Text
 
-''' <summary>Part 2: the jobs of Avvio, then the rules that the invoice XML rests on.</summary>
+''' <summary>Part 2: what Avvio does for its host, then the rules that the invoice XML rests on.</summary>
 Public Class AvvioTest
     Private Shared Function Valore(ByVal x As XElement, ByVal nome As String) As String
         Dim e = x.Descendants(nome).FirstOrDefault()

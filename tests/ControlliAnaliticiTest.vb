@@ -1,7 +1,7 @@
 Imports AlteTor
 Imports Telerik.WinControls.UI
 
-''' <summary>Part 1: the jobs of the forms on the SQL Server stand-in's sample data, then their branches.</summary>
+''' <summary>Part 1: what the forms do on the SQL Server stand-in's sample data, then their branches.</summary>
 Public Class ControlliAnaliticiTest
     Implements IDisposable
 
